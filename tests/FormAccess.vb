@@ -48,6 +48,6 @@ Friend Module FormAccess
 
     ''' <summary>The R channel of each pixel, row by row: the gray of a mask.</summary>
     Function Grays(bmp As Bitmap) As Integer()
-        Return Enumerable.Range(0, bmp.Width * bmp.Height).Select(Function(i) CInt(bmp.GetPixel(i Mod bmp.Width, i \ bmp.Width).R)).ToArray()
+        Return Pixels(bmp).Select(Function(v) CInt(Color.FromArgb(v).R)).ToArray()
     End Function
 End Module
