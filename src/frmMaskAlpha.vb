@@ -116,7 +116,7 @@ Public Class frmMaskAlpha
 
         If (SaveFileDialog1.ShowDialog() = DialogResult.OK) Then
             ' A .pna file is written as PNG data.
-            If (Path.GetExtension(SaveFileDialog1.FileName) = ".png" OrElse Path.GetExtension(SaveFileDialog1.FileName) = ".pna") Then
+            If (Path.GetExtension(SaveFileDialog1.FileName).ToLower() = ".png" OrElse Path.GetExtension(SaveFileDialog1.FileName).ToLower() = ".pna") Then
                 'PNG
                 Try
                     bmp.Save(SaveFileDialog1.FileName, ImageFormat.Png)
@@ -128,7 +128,7 @@ Public Class frmMaskAlpha
                     Return False
                 End Try
 
-            ElseIf (Path.GetExtension(SaveFileDialog1.FileName) = ".bmp") Then
+            ElseIf (Path.GetExtension(SaveFileDialog1.FileName).ToLower() = ".bmp") Then
                 'bmp
                 Try
                     bmp.Save(SaveFileDialog1.FileName, ImageFormat.Bmp)
@@ -140,7 +140,7 @@ Public Class frmMaskAlpha
                     Return False
                 End Try
 
-            ElseIf (Path.GetExtension(SaveFileDialog1.FileName) = ".tga") Then
+            ElseIf (Path.GetExtension(SaveFileDialog1.FileName).ToLower() = ".tga") Then
                 'TGA
                 Try
                     mdlTGA.SaveTGAFile(SaveFileDialog1.FileName, bmp, Me)
@@ -265,6 +265,8 @@ Public Class frmMaskAlpha
             picMask.Image = Nothing
         End If
 
+        ' The preview below is this form's own bitmap, so the one it replaces is released after.
+        Dim oldPreview As Image = picDist.Image
         If Not m_DistBitmap Is Nothing Then
             ' The transparent image is always shown over the selected background, drawn into a new
             ' bitmap. With no image, the box shows the background alone at the box's size.
@@ -277,6 +279,7 @@ Public Class frmMaskAlpha
         Else
             picDist.Image = GetDistImageWithBackimage()
         End If
+        If Not oldPreview Is Nothing Then oldPreview.Dispose()
 
         picSrc.Refresh()
         picMask.Refresh()
@@ -364,6 +367,7 @@ Public Class frmMaskAlpha
         lblMsg.Text = "ベース画像生成中"
         statusbar.Refresh()
         newMask = RemoveAlpha(newSrc)
+        If newSrc IsNot m_DistBitmap Then newSrc.Dispose()
 
         If Not m_SrcBitmap Is Nothing Then
             m_SrcBitmap.Dispose()
@@ -855,18 +859,22 @@ Public Class frmMaskAlpha
                 Dim hs As Drawing2D.HatchStyle = Drawing2D.HatchStyle.ForwardDiagonal
                 Dim hb As New Drawing2D.HatchBrush(hs, Color.LightGray, Color.Gray)
                 g.FillRectangle(hb, 0, 0, bmp.Width, bmp.Height)
+                hb.Dispose()
             ElseIf m_BackImage = 1 Then
                 Dim hs As Drawing2D.HatchStyle = Drawing2D.HatchStyle.DarkUpwardDiagonal
                 Dim hb As New Drawing2D.HatchBrush(hs, Color.LightGray, Color.DarkGray)
                 g.FillRectangle(hb, 0, 0, bmp.Width, bmp.Height)
+                hb.Dispose()
             ElseIf m_BackImage = 2 Then
                 Dim hs As Drawing2D.HatchStyle = Drawing2D.HatchStyle.HorizontalBrick
                 Dim hb As New Drawing2D.HatchBrush(hs, Color.Brown, Color.DarkRed)
                 g.FillRectangle(hb, 0, 0, bmp.Width, bmp.Height)
+                hb.Dispose()
             ElseIf m_BackImage = 3 Then
                 Dim lgb As New Drawing2D.LinearGradientBrush(g.VisibleClipBounds, _
                     Color.Blue, Color.SkyBlue, Drawing2D.LinearGradientMode.Vertical)
                 g.FillRectangle(lgb, g.VisibleClipBounds)
+                lgb.Dispose()
             End If
             If Not m_DistBitmap Is Nothing Then
                 g.DrawImage(m_DistBitmap, New Rectangle(0, 0, bmp.Width, bmp.Height))
@@ -1042,6 +1050,7 @@ Public Class frmMaskAlpha
         End If
         ClearSrcImage()
         ClearMaskImage()
+        ClearDistImage()
         ' Detaches the disposed bitmaps from the picture boxes before the modal dialog lets them
         ' repaint.
         ShowImages()
@@ -1061,7 +1070,9 @@ Public Class frmMaskAlpha
         ShowImages()
         ' Any loaded image is converted to opaque grayscale. A cancelled load passes Nothing, and
         ' GrayColor returns Nothing.
-        m_MaskBitmap = GrayColor(LoadImage())
+        Dim loaded As Bitmap = LoadImage()
+        m_MaskBitmap = GrayColor(loaded)
+        If Not loaded Is Nothing Then loaded.Dispose()
         If Not m_MaskBitmap Is Nothing Then
             lblMsg.Text = lblMsg.Text + " (不透明化・グレースケール化済)"
         End If
@@ -1080,7 +1091,9 @@ Public Class frmMaskAlpha
         ShowImages()
         ' The base is forced opaque. Its top-left pixel becomes the background color for mask
         ' generation, with the threshold back at 0.
-        m_SrcBitmap = RemoveAlpha(LoadImage())
+        Dim loaded As Bitmap = LoadImage()
+        m_SrcBitmap = RemoveAlpha(loaded)
+        If Not loaded Is Nothing Then loaded.Dispose()
         If Not m_SrcBitmap Is Nothing Then
             m_S2MBackColor = m_SrcBitmap.GetPixel(0, 0)
             lblS2MBackColor.BackColor = m_S2MBackColor
@@ -1102,6 +1115,7 @@ Public Class frmMaskAlpha
         End If
         ClearSrcImage()
         ClearMaskImage()
+        ClearDistImage()
         ShowImages()
         m_DistBitmap = bmp
         ShowImages()
@@ -1121,6 +1135,7 @@ Public Class frmMaskAlpha
         ClearDistImage()
         ShowImages()
         m_MaskBitmap = GrayColor(bmp)
+        bmp.Dispose()
         If Not m_MaskBitmap Is Nothing Then
             lblMsg.Text = lblMsg.Text + " (不透明化・グレースケール化済)"
         End If
@@ -1141,6 +1156,7 @@ Public Class frmMaskAlpha
         ClearDistImage()
         ShowImages()
         m_SrcBitmap = RemoveAlpha(bmp)
+        bmp.Dispose()
         If Not m_SrcBitmap Is Nothing Then
             m_S2MBackColor = m_SrcBitmap.GetPixel(0, 0)
             lblS2MBackColor.BackColor = m_S2MBackColor

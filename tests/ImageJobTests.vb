@@ -160,6 +160,10 @@ Public Class ImageJobTests
             frm.btnBackImage.PerformClick()
             Assert.Equal("0", frm.btnBackImage.Text)
             Assert.NotEqual(Color.White.ToArgb(), Pixels(frm.picDist.Image)(0))
+            ' Each redraw releases the preview that it replaces.
+            Dim shown As Image = frm.picDist.Image
+            frm.btnBackImage.PerformClick()
+            Assert.Throws(Of ArgumentException)(Function() shown.Width)
         End Using
     End Sub
 
