@@ -20,7 +20,7 @@ Public Class frmMaskAlpha
     Private prevWindowState As Integer
     Private prevWindowWidth As Integer
 
-    Public Sub ShowMegLabel(ByVal msg As String)
+    Public Sub ShowMsgLabel(ByVal msg As String)
         lblMsg.Text = msg
         ' Refreshes the status bar at once, because the long pixel loops block normal painting.
         statusbar.Refresh()
@@ -42,7 +42,7 @@ Public Class frmMaskAlpha
         If (OpenFileDialog1.ShowDialog() = DialogResult.OK) Then
             Try
                 Dim retBmp As Bitmap = New Bitmap(OpenFileDialog1.FileName)
-                ShowMegLabel("ロード完了:" + retBmp.Width.ToString + "x" + retBmp.Height.ToString + "　(" + retBmp.PixelFormat.ToString + ")")
+                ShowMsgLabel("ロード完了:" + retBmp.Width.ToString + "x" + retBmp.Height.ToString + "　(" + retBmp.PixelFormat.ToString + ")")
 
                 ' The save dialog is seeded only on the first load, so later saves keep the name
                 ' chosen earlier.
@@ -53,7 +53,7 @@ Public Class frmMaskAlpha
 
             Catch ex As Exception
                 MsgBox("ロードに失敗しました" + vbCrLf + ex.Message, MsgBoxStyle.Critical)
-                ShowMegLabel("ロードに失敗しました")
+                ShowMsgLabel("ロードに失敗しました")
                 Return Nothing
 
             End Try
@@ -73,20 +73,20 @@ Public Class frmMaskAlpha
                 ' A new Bitmap is made from the clipboard image, so the result does not share that
                 ' image.
                 Dim retBmp As New Bitmap(Img)
-                ShowMegLabel("ペースト完了:" + retBmp.Width.ToString + "x" + retBmp.Height.ToString + "　(" + retBmp.PixelFormat.ToString + ")")
+                ShowMsgLabel("ペースト完了:" + retBmp.Width.ToString + "x" + retBmp.Height.ToString + "　(" + retBmp.PixelFormat.ToString + ")")
                 Return retBmp
             Else
                 ' Reached when the clipboard holds no Bitmap format. A DIB stream alone is
                 ' reported as unreadable, and Nothing is returned.
                 Dim st As MemoryStream = CType(data.GetData(DataFormats.Dib), MemoryStream)
                 If st IsNot Nothing Then
-                    ShowMegLabel("読み込めない画像データです")
+                    ShowMsgLabel("読み込めない画像データです")
                 End If
                 Return Nothing
             End If
         Catch ex As Exception
             MsgBox("クリップボードからデータを取り出せません" + vbCrLf + ex.Message, MsgBoxStyle.Critical)
-            ShowMegLabel("クリップボードからデータを取り出せません")
+            ShowMsgLabel("クリップボードからデータを取り出せません")
         End Try
         Return Nothing
     End Function
@@ -120,11 +120,11 @@ Public Class frmMaskAlpha
                 'PNG
                 Try
                     bmp.Save(SaveFileDialog1.FileName, ImageFormat.Png)
-                    ShowMegLabel("保存完了:" + SaveFileDialog1.FileName)
+                    ShowMsgLabel("保存完了:" + SaveFileDialog1.FileName)
                     Return True
                 Catch ex As Exception
                     MsgBox("保存に失敗しました" + vbCrLf + ex.Message, MsgBoxStyle.Critical)
-                    ShowMegLabel("保存に失敗しました")
+                    ShowMsgLabel("保存に失敗しました")
                     Return False
                 End Try
 
@@ -132,11 +132,11 @@ Public Class frmMaskAlpha
                 'bmp
                 Try
                     bmp.Save(SaveFileDialog1.FileName, ImageFormat.Bmp)
-                    ShowMegLabel("保存完了:" + SaveFileDialog1.FileName)
+                    ShowMsgLabel("保存完了:" + SaveFileDialog1.FileName)
                     Return True
                 Catch ex As Exception
                     MsgBox("保存に失敗しました" + vbCrLf + ex.Message, MsgBoxStyle.Critical)
-                    ShowMegLabel("保存に失敗しました")
+                    ShowMsgLabel("保存に失敗しました")
                     Return False
                 End Try
 
@@ -144,17 +144,17 @@ Public Class frmMaskAlpha
                 'TGA
                 Try
                     mdlTGA.SaveTGAFile(SaveFileDialog1.FileName, bmp, Me)
-                    ShowMegLabel("保存完了:" + SaveFileDialog1.FileName)
+                    ShowMsgLabel("保存完了:" + SaveFileDialog1.FileName)
                     Return True
                 Catch ex As Exception
                     MsgBox("保存に失敗しました" + vbCrLf + ex.Message, MsgBoxStyle.Critical)
-                    ShowMegLabel("保存に失敗しました")
+                    ShowMsgLabel("保存に失敗しました")
                     Return False
                 End Try
 
             Else
                 MsgBox("保存フォーマットが不明です。", MsgBoxStyle.Critical)
-                ShowMegLabel("保存フォーマットが不明です")
+                ShowMsgLabel("保存フォーマットが不明です")
 
             End If
 
@@ -171,12 +171,12 @@ Public Class frmMaskAlpha
             Return True
         Catch ex As Exception
             MsgBox("クリップボードにデータを書き込めません" + vbCrLf + ex.Message, MsgBoxStyle.Critical)
-            ShowMegLabel("クリップボードにデータを書き込めません")
+            ShowMsgLabel("クリップボードにデータを書き込めません")
         End Try
         Return False
     End Function
 
-    Private Function CopyImageOnWihte(ByVal bmp As Bitmap) As Boolean
+    Private Function CopyImageOnWhite(ByVal bmp As Bitmap) As Boolean
 
         Try
             Dim WhiteImage As New Bitmap(bmp.Width, bmp.Height)
@@ -196,7 +196,7 @@ Public Class frmMaskAlpha
                     End If
                     WhiteImage.SetPixel(x, y, c)
                 Next
-                ShowMegLabel("透過色変換中 - " + ((y + 1) * 100 \ (my + 1)).ToString + "%")
+                ShowMsgLabel("透過色変換中 - " + ((y + 1) * 100 \ (my + 1)).ToString + "%")
             Next
 
             ' The clipboard copy is flattened onto an opaque white background.
@@ -207,7 +207,7 @@ Public Class frmMaskAlpha
             End Using
 
             Clipboard.SetDataObject(un_alpha, True)
-            ShowMegLabel("コピー完了")
+            ShowMsgLabel("コピー完了")
 
             un_alpha.Dispose()
             WhiteImage.Dispose()
@@ -215,7 +215,7 @@ Public Class frmMaskAlpha
 
         Catch ex As Exception
             MsgBox("クリップボードにデータを書き込めません" + vbCrLf + ex.Message, MsgBoxStyle.Critical)
-            ShowMegLabel("クリップボードにデータを書き込めません")
+            ShowMsgLabel("クリップボードにデータを書き込めません")
         End Try
         Return False
     End Function
@@ -493,7 +493,7 @@ Public Class frmMaskAlpha
                 End If
 
             Next
-            ShowMegLabel("マスク画像生成中 - " + ((y + 1) * 100 \ (my + 1)).ToString + "%")
+            ShowMsgLabel("マスク画像生成中 - " + ((y + 1) * 100 \ (my + 1)).ToString + "%")
         Next
 
         If Not m_MaskBitmap Is Nothing Then
@@ -519,7 +519,7 @@ Public Class frmMaskAlpha
         ' A 1x1 image has no neighbors. Without this exit, cnt would be 0 and the edge-aware
         ' division below would divide by zero.
         If (mx = 0 And my = 0) Then Exit Sub
-        Dim boodImage As Boolean = chkBorder.Checked
+        Dim keepBorder As Boolean = chkBorder.Checked
         Dim x, y, gray, nowcolor, cnt As Integer
 
         For y = 0 To my
@@ -564,7 +564,7 @@ Public Class frmMaskAlpha
                         gray += m_MaskBitmap.GetPixel(x + 1, y).R
                         cnt += 1
                     End If
-                    If boodImage Then
+                    If keepBorder Then
                         ' Edge-aware mode averages only the neighbors that exist and boosts the
                         ' average by 16/15. With 3 of 8 neighbors white: (765+4)\8 = 96, then
                         ' 96*16\15 = 102. At a corner with 3 white neighbors: (769\3)*16\15 = 273,
@@ -616,7 +616,7 @@ Public Class frmMaskAlpha
         Dim mx As Integer = m_MaskBitmap.Width - 1
         Dim my As Integer = m_MaskBitmap.Height - 1
         If (mx = 0 And my = 0) Then Exit Sub
-        Dim boodImage As Boolean = chkBorder.Checked
+        Dim keepBorder As Boolean = chkBorder.Checked
         Dim x, y, gray, nowcolor, cnt As Integer
 
         For y = 0 To my
@@ -661,7 +661,7 @@ Public Class frmMaskAlpha
                         gray += m_MaskBitmap.GetPixel(x + 1, y).R
                         cnt += 1
                     End If
-                    If boodImage Then
+                    If keepBorder Then
                         ' The neighbor average drops by 16, then scales by 16/15. With 4 of 8
                         ' neighbors white: (1024\8 - 16)*16\15 = 119. With all 8 white: 239*16\15
                         ' = 254, clamped to 255, so a pixel surrounded by white stays white.
@@ -699,7 +699,7 @@ Public Class frmMaskAlpha
 
     End Sub
 
-    Private Sub AntiAreasMask()
+    Private Sub AntiAliasMask()
         If m_MaskBitmap Is Nothing Then
             ShowMsgNoTarget()
             Exit Sub
@@ -710,7 +710,7 @@ Public Class frmMaskAlpha
         Dim mx As Integer = m_MaskBitmap.Width - 1
         Dim my As Integer = m_MaskBitmap.Height - 1
         If (mx = 0 And my = 0) Then Exit Sub
-        Dim boodImage As Boolean = chkBorder.Checked
+        Dim keepBorder As Boolean = chkBorder.Checked
         Dim x, y, gray, cnt As Integer
 
         For y = 0 To my
@@ -752,7 +752,7 @@ Public Class frmMaskAlpha
                     gray += m_MaskBitmap.GetPixel(x + 1, y).R
                     cnt += 1
                 End If
-                If boodImage Then
+                If keepBorder Then
                     gray = gray \ cnt
                 Else
                     ' Dividing by 9 counts missing neighbors as black, so edges darken. An
@@ -1027,7 +1027,7 @@ Public Class frmMaskAlpha
 
     Private Sub btnAAmask_Click(sender As Object, e As EventArgs) Handles btnAAmask.Click
         'マスク画像のアンチエイリアス
-        AntiAreasMask()
+        AntiAliasMask()
 
     End Sub
 
@@ -1036,7 +1036,7 @@ Public Class frmMaskAlpha
         ExpandMask()
     End Sub
 
-    Private Sub btnCutMask_Click_1(sender As Object, e As EventArgs) Handles btnCutMask.Click
+    Private Sub btnCutMask_Click(sender As Object, e As EventArgs) Handles btnCutMask.Click
         'マスク画像を削る
         CuttingMask()
     End Sub
@@ -1200,7 +1200,7 @@ Public Class frmMaskAlpha
             ShowMsgNoTarget()
             Exit Sub
         End If
-        CopyImageOnWihte(m_DistBitmap)
+        CopyImageOnWhite(m_DistBitmap)
     End Sub
 
     Private Sub btnCopyMask_Click(sender As Object, e As EventArgs) Handles btnCopyMask.Click

@@ -30,7 +30,7 @@ Module mdlTGA
                     c = bmp.GetPixel(x, y)
                     bw.Write(New Byte() {c.B, c.G, c.R, c.A})
                 Next
-                frm.ShowMegLabel("TGA保存中 - " + ((y + 1) * 100 \ (my + 1)).ToString + "%")
+                frm.ShowMsgLabel("TGA保存中 - " + ((y + 1) * 100 \ (my + 1)).ToString + "%")
             Next
         End Using
     End Sub
