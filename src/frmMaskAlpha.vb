@@ -192,7 +192,7 @@ Public Class frmMaskAlpha
                     ElseIf c.R = 255 AndAlso c.G = 255 AndAlso c.B = 255 Then
                         ' Pure white content is lowered to 254 so that it stays distinct from the
                         ' transparent areas, which become 255 after flattening.
-                        c = Color.FromArgb(CInt(c.A), 254, 254, 254)
+                        c = Color.FromArgb(c.A, 254, 254, 254)
                     End If
                     WhiteImage.SetPixel(x, y, c)
                 Next
@@ -316,9 +316,9 @@ Public Class frmMaskAlpha
             ' channel so that mask generation at threshold 0 cannot take them for background. For
             ' example, background (0,0,0) gives (1,1,1), and (255,128,0) gives (254,127,1). A zero
             ' channel moves up instead of down.
-            If m_A2MBackColor.R > 0 Then prevR = CInt(m_A2MBackColor.R) - 1
-            If m_A2MBackColor.G > 0 Then prevG = CInt(m_A2MBackColor.G) - 1
-            If m_A2MBackColor.B > 0 Then prevB = CInt(m_A2MBackColor.B) - 1
+            If m_A2MBackColor.R > 0 Then prevR = m_A2MBackColor.R - 1
+            If m_A2MBackColor.G > 0 Then prevG = m_A2MBackColor.G - 1
+            If m_A2MBackColor.B > 0 Then prevB = m_A2MBackColor.B - 1
 
             For y As Integer = 0 To my
                 For x As Integer = 0 To mx
@@ -335,18 +335,18 @@ Public Class frmMaskAlpha
                             ' semi-transparent pixel still gets the one-step shift below.
                             If chkA2MLineColor.Checked AndAlso srcColor.A < 255 Then
                                 '透過色と半透明色の置き換えの両方が有効でアルファが255ではない
-                                srcColor = Color.FromArgb(CInt(srcColor.A), CInt(m_A2MLineColor.R), CInt(m_A2MLineColor.G), CInt(m_A2MLineColor.B))
+                                srcColor = Color.FromArgb(srcColor.A, m_A2MLineColor.R, m_A2MLineColor.G, m_A2MLineColor.B)
                             End If
                             If srcColor.R = m_A2MBackColor.R AndAlso _
                                 srcColor.G = m_A2MBackColor.G AndAlso _
                                 srcColor.B = m_A2MBackColor.B Then
-                                srcColor = Color.FromArgb(CInt(srcColor.A), prevR, prevG, prevB)
+                                srcColor = Color.FromArgb(srcColor.A, prevR, prevG, prevB)
                             End If
                             newSrc.SetPixel(x, y, srcColor)
                         End If
                     ElseIf chkA2MLineColor.Checked AndAlso srcColor.A < 255 Then
                         '半透明色の置き換えのみ有効でアルファが255ではない
-                        newSrc.SetPixel(x, y, Color.FromArgb(CInt(srcColor.A), CInt(m_A2MLineColor.R), CInt(m_A2MLineColor.G), CInt(m_A2MLineColor.B)))
+                        newSrc.SetPixel(x, y, Color.FromArgb(srcColor.A, m_A2MLineColor.R, m_A2MLineColor.G, m_A2MLineColor.B))
                     Else
                         newSrc.SetPixel(x, y, srcColor)
                     End If
@@ -417,7 +417,7 @@ Public Class frmMaskAlpha
         End If
         ' The output is always 32bpp ARGB so the alpha taken from the mask is kept.
         Dim newAlpha As New Bitmap(m_SrcBitmap.Width, m_SrcBitmap.Height, PixelFormat.Format32bppArgb)
-        Dim srcColor, maskColor, distColor As Color
+        Dim srcColor, maskColor As Color
         Dim gray As Integer
         Dim mx As Integer = m_SrcBitmap.Width - 1
         Dim my As Integer = m_SrcBitmap.Height - 1
@@ -428,8 +428,7 @@ Public Class frmMaskAlpha
                 ' Only the mask's R channel is used as alpha. Masks loaded or pasted pass through
                 ' GrayColor, so their R equals their gray value.
                 gray = maskColor.R
-                distColor = Color.FromArgb(gray, CInt(srcColor.R), CInt(srcColor.G), CInt(srcColor.B))
-                newAlpha.SetPixel(x, y, distColor)
+                newAlpha.SetPixel(x, y, Color.FromArgb(gray, srcColor.R, srcColor.G, srcColor.B))
             Next
             lblMsg.Text = "透過画像生成中 - " + ((y + 1) * 100 \ (my + 1)).ToString + "%"
             statusbar.Refresh()
@@ -513,7 +512,6 @@ Public Class frmMaskAlpha
         End If
 
         Dim newMask As New Bitmap(m_MaskBitmap.Width, m_MaskBitmap.Height)
-        Dim maskColor As Color
         Dim mx As Integer = m_MaskBitmap.Width - 1
         Dim my As Integer = m_MaskBitmap.Height - 1
         ' A 1x1 image has no neighbors. Without this exit, cnt would be 0 and the edge-aware
@@ -524,8 +522,7 @@ Public Class frmMaskAlpha
 
         For y = 0 To my
             For x = 0 To mx
-                maskColor = m_MaskBitmap.GetPixel(x, y)
-                nowcolor = maskColor.R
+                nowcolor = m_MaskBitmap.GetPixel(x, y).R
                 ' Pure white is already at the maximum, so it is copied unchanged.
                 If (nowcolor = 255) Then
                     newMask.SetPixel(x, y, Color.FromArgb(255, nowcolor, nowcolor, nowcolor))
@@ -612,7 +609,6 @@ Public Class frmMaskAlpha
         End If
 
         Dim newMask As New Bitmap(m_MaskBitmap.Width, m_MaskBitmap.Height)
-        Dim maskColor As Color
         Dim mx As Integer = m_MaskBitmap.Width - 1
         Dim my As Integer = m_MaskBitmap.Height - 1
         If (mx = 0 And my = 0) Then Exit Sub
@@ -621,8 +617,7 @@ Public Class frmMaskAlpha
 
         For y = 0 To my
             For x = 0 To mx
-                maskColor = m_MaskBitmap.GetPixel(x, y)
-                nowcolor = maskColor.R
+                nowcolor = m_MaskBitmap.GetPixel(x, y).R
                 ' Pure black is already at the minimum, so it is copied unchanged.
                 If (nowcolor = 0) Then
                     newMask.SetPixel(x, y, Color.FromArgb(255, nowcolor, nowcolor, nowcolor))
@@ -706,7 +701,6 @@ Public Class frmMaskAlpha
         End If
 
         Dim newMask As New Bitmap(m_MaskBitmap.Width, m_MaskBitmap.Height)
-        Dim maskColor As Color
         Dim mx As Integer = m_MaskBitmap.Width - 1
         Dim my As Integer = m_MaskBitmap.Height - 1
         If (mx = 0 And my = 0) Then Exit Sub
@@ -715,10 +709,9 @@ Public Class frmMaskAlpha
 
         For y = 0 To my
             For x = 0 To mx
-                maskColor = m_MaskBitmap.GetPixel(x, y)
                 ' This is a 3x3 box blur that includes the pixel itself. The +1 biases rounding. A
                 ' black pixel with 8 white neighbors gives (1+2040)\9 = 226.
-                gray = CInt(maskColor.R) + 1
+                gray = m_MaskBitmap.GetPixel(x, y).R + 1
                 cnt = 1
                 If y > 0 Then
                     gray += m_MaskBitmap.GetPixel(x, y - 1).R
@@ -787,11 +780,11 @@ Public Class frmMaskAlpha
         ' pixel is fully opaque while R, G and B pass through. Pixels that were transparent show
         ' whatever RGB they stored.
         Dim cm As New ColorMatrix(New Single()() { _
-            New [Single]() {1, 0, 0, 0, 0}, _
-            New [Single]() {0, 1, 0, 0, 0}, _
-            New [Single]() {0, 0, 1, 0, 0}, _
-            New [Single]() {0, 0, 0, 0, 0}, _
-            New [Single]() {0, 0, 0, 1, 1}})
+            New Single() {1, 0, 0, 0, 0}, _
+            New Single() {0, 1, 0, 0, 0}, _
+            New Single() {0, 0, 1, 0, 0}, _
+            New Single() {0, 0, 0, 0, 0}, _
+            New Single() {0, 0, 0, 1, 1}})
         Dim ia As New ImageAttributes()
         ia.SetColorMatrix(cm)
         Using g As Graphics = Graphics.FromImage(bmp)
@@ -807,11 +800,11 @@ Public Class frmMaskAlpha
         ' Output R, G and B all take the input alpha, and output alpha is forced to 1.0. A pixel
         ' with alpha 128 becomes opaque (128,128,128), so the mask gray equals the old alpha.
         Dim cm As New ColorMatrix(New Single()() { _
-            New [Single]() {0, 0, 0, 0, 0}, _
-            New [Single]() {0, 0, 0, 0, 0}, _
-            New [Single]() {0, 0, 0, 0, 0}, _
-            New [Single]() {1, 1, 1, 0, 0}, _
-            New [Single]() {0, 0, 0, 1, 1}})
+            New Single() {0, 0, 0, 0, 0}, _
+            New Single() {0, 0, 0, 0, 0}, _
+            New Single() {0, 0, 0, 0, 0}, _
+            New Single() {1, 1, 1, 0, 0}, _
+            New Single() {0, 0, 0, 1, 1}})
         Dim ia As New ImageAttributes()
         ia.SetColorMatrix(cm)
         Using g As Graphics = Graphics.FromImage(bmp)
@@ -828,11 +821,11 @@ Public Class frmMaskAlpha
         ' to 1.0, so white stays 255, and (255,0,0) gives 51. Only the R channel of the mask is
         ' read later.
         Dim cm As New ColorMatrix(New Single()() { _
-            New [Single]() {0.2F, 0.2F, 0.2F, 0, 0}, _
-            New [Single]() {0.7F, 0.7F, 0.7F, 0, 0}, _
-            New [Single]() {0.1F, 0.1F, 0.1F, 0, 0}, _
-            New [Single]() {0, 0, 0, 0, 0}, _
-            New [Single]() {0, 0, 0, 1, 1}})
+            New Single() {0.2F, 0.2F, 0.2F, 0, 0}, _
+            New Single() {0.7F, 0.7F, 0.7F, 0, 0}, _
+            New Single() {0.1F, 0.1F, 0.1F, 0, 0}, _
+            New Single() {0, 0, 0, 0, 0}, _
+            New Single() {0, 0, 0, 1, 1}})
         Dim ia As New ImageAttributes()
         ia.SetColorMatrix(cm)
         Using g As Graphics = Graphics.FromImage(bmp)
@@ -856,18 +849,15 @@ Public Class frmMaskAlpha
             ' Valid values are 0 to 4 (btnBackImage cycles Mod 5). Value 4 fills nothing, leaving
             ' plain white.
             If m_BackImage = 0 Then
-                Dim hs As Drawing2D.HatchStyle = Drawing2D.HatchStyle.ForwardDiagonal
-                Dim hb As New Drawing2D.HatchBrush(hs, Color.LightGray, Color.Gray)
+                Dim hb As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.ForwardDiagonal, Color.LightGray, Color.Gray)
                 g.FillRectangle(hb, 0, 0, bmp.Width, bmp.Height)
                 hb.Dispose()
             ElseIf m_BackImage = 1 Then
-                Dim hs As Drawing2D.HatchStyle = Drawing2D.HatchStyle.DarkUpwardDiagonal
-                Dim hb As New Drawing2D.HatchBrush(hs, Color.LightGray, Color.DarkGray)
+                Dim hb As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkUpwardDiagonal, Color.LightGray, Color.DarkGray)
                 g.FillRectangle(hb, 0, 0, bmp.Width, bmp.Height)
                 hb.Dispose()
             ElseIf m_BackImage = 2 Then
-                Dim hs As Drawing2D.HatchStyle = Drawing2D.HatchStyle.HorizontalBrick
-                Dim hb As New Drawing2D.HatchBrush(hs, Color.Brown, Color.DarkRed)
+                Dim hb As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.HorizontalBrick, Color.Brown, Color.DarkRed)
                 g.FillRectangle(hb, 0, 0, bmp.Width, bmp.Height)
                 hb.Dispose()
             ElseIf m_BackImage = 3 Then
@@ -948,7 +938,7 @@ Public Class frmMaskAlpha
 
     Private Sub lblS2MBackColor_Click(sender As Object, e As EventArgs) Handles lblS2MBackColor.Click
         ColorDialog1.Color = m_S2MBackColor
-        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then
             m_S2MBackColor = ColorDialog1.Color
         End If
         ShowColorOption()
@@ -956,7 +946,7 @@ Public Class frmMaskAlpha
 
     Private Sub lblA2MBackColor_Click(sender As Object, e As EventArgs) Handles lblA2MBackColor.Click
         ColorDialog1.Color = m_A2MBackColor
-        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then
             m_A2MBackColor = ColorDialog1.Color
         End If
         ShowColorOption()
@@ -964,7 +954,7 @@ Public Class frmMaskAlpha
 
     Private Sub lblA2MLineColor_Click(sender As Object, e As EventArgs) Handles lblA2MLineColor.Click
         ColorDialog1.Color = m_A2MLineColor
-        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If ColorDialog1.ShowDialog() = DialogResult.OK Then
             m_A2MLineColor = ColorDialog1.Color
         End If
         ShowColorOption()
