@@ -115,8 +115,9 @@ Public Class frmMaskAlpha
         End With
 
         If (SaveFileDialog1.ShowDialog() = DialogResult.OK) Then
+            Dim ext As String = Path.GetExtension(SaveFileDialog1.FileName).ToLower()
             ' A .pna file is written as PNG data.
-            If (Path.GetExtension(SaveFileDialog1.FileName).ToLower() = ".png" OrElse Path.GetExtension(SaveFileDialog1.FileName).ToLower() = ".pna") Then
+            If (ext = ".png" OrElse ext = ".pna") Then
                 'PNG
                 Try
                     bmp.Save(SaveFileDialog1.FileName, ImageFormat.Png)
@@ -128,7 +129,7 @@ Public Class frmMaskAlpha
                     Return False
                 End Try
 
-            ElseIf (Path.GetExtension(SaveFileDialog1.FileName).ToLower() = ".bmp") Then
+            ElseIf (ext = ".bmp") Then
                 'bmp
                 Try
                     bmp.Save(SaveFileDialog1.FileName, ImageFormat.Bmp)
@@ -140,7 +141,7 @@ Public Class frmMaskAlpha
                     Return False
                 End Try
 
-            ElseIf (Path.GetExtension(SaveFileDialog1.FileName).ToLower() = ".tga") Then
+            ElseIf (ext = ".tga") Then
                 'TGA
                 Try
                     mdlTGA.SaveTGAFile(SaveFileDialog1.FileName, bmp, Me)
